@@ -1,0 +1,114 @@
+' Test helpers: answer the modal dialogs that open on the test's thread, pump the message loop,
+' make test files and open cryptic's main window as its splash does.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Module Dialogs
+    ' Applies one step to each modal dialog that comes to the top, in order.
+    Public Sub Answer(ByVal ParamArray steps() As Action(Of Form))
+        Dim todo As New Queue(Of Action(Of Form))(steps)
+        Dim last As Form = Nothing
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               Dim top As Form = Nothing
+                               For Each f As Form In Application.OpenForms
+                                   If f.Visible And f.Modal Then top = f
+                               Next
+                               If top Is Nothing Or top Is last Then Exit Sub
+                               last = top
+                               If todo.Count = 0 Then
+                                   t.Stop()
+                               Else
+                                   ' Run after this tick, since a step may open another modal dialog.
+                                   Dim [step] As Action(Of Form) = todo.Dequeue()
+                                   top.BeginInvoke([step], top)
+                               End If
+                           End Sub
+        t.Start()
+    End Sub
+
+    ' A step that clicks the button with this caption.
+    Public Function Click(ByVal caption As String) As Action(Of Form)
+        Return Sub(f) Find(f, caption).PerformClick()
+    End Function
+
+    Private Function Find(ByVal c As Control, ByVal caption As String) As Button
+        For Each k As Control In c.Controls
+            If TypeOf k Is Button AndAlso k.Text.Replace("&", "") = caption Then Return k
+            Dim b As Button = Find(k, caption)
+            If b IsNot Nothing Then Return b
+        Next
+        Return Nothing
+    End Function
+
+    ' A step that types the key in both entries of cryptic's Secret dialog and presses OK.
+    Public Function EnterKey(ByVal key1 As String, Optional ByVal key2 As String = Nothing, Optional ByVal save As Boolean = False) As Action(Of Form)
+        Return Sub(f)
+                   Dim s As Secret = f
+                   s.SaveKeyCB.Checked = save
+                   s.TextBox1.Text = key1
+                   s.TextBox2.Text = If(key2, key1)
+                   s.OkBTN.PerformClick()
+               End Sub
+    End Function
+
+    Public Function Pump(ByVal done As Func(Of Boolean), Optional ByVal seconds As Integer = 60) As Boolean
+        Dim till As Date = Now.AddSeconds(seconds)
+        Do Until done() Or Now > till
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        Loop
+        Return done()
+    End Function
+
+    Public Function NewFolder() As String
+        Dim d As String = Path.Combine(Path.GetTempPath(), "sectest-" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(d)
+        Return d
+    End Function
+
+    ' A file with whole-second stamps, which keep their value when copied under Mono.
+    Public Function NewFile(ByVal text As String, Optional ByVal folder As String = Nothing, Optional ByVal name As String = "file.txt") As String
+        Dim p As String = Path.Combine(If(folder, NewFolder()), name)
+        File.WriteAllText(p, text)
+        Dim stamp As New Date(2026, 1, 2, 3, 4, 5)
+        File.SetCreationTime(p, stamp)
+        File.SetLastWriteTime(p, stamp)
+        Return p
+    End Function
+
+    ' Clears the saved settings and shared state, then opens the main window, which enters the key at start-up.
+    Public Function OpenMain(ByVal key As String, Optional ByVal reset As Boolean = True) As Form1
+        If reset Then
+            RemoveKeyFolder("Eoptions")
+            For i As Integer = 0 To maxfolders
+                RemoveKeyFolder("Folder" & i)
+            Next
+        End If
+        MSGqueue.Clear()
+        TerminateMe = False
+        Dim f As New Form1
+        Answer(EnterKey(key), Click("Yes"))
+        f.Show()
+        Assert.True(Pump(Function() Not f.InitTimer.Enabled))
+        Return f
+    End Function
+
+    Public Sub AddFolder(ByVal f As Form1, ByVal folder As String, ByVal filter As String)
+        f.FolderTBX.Text = folder
+        f.FilterTBX.Text = filter
+        f.AddBTN.PerformClick()
+    End Sub
+
+    ' Presses Start and waits for the worker to end; True when it ended in time.
+    Public Function RunWorker(ByVal f As Form1) As Boolean
+        f.StartBTN.PerformClick()
+        Return Pump(Function() f.StartBTN.Enabled, 90)
+    End Function
+
+    Public Function Shown(ByVal f As Form1, ByVal text As String) As Boolean
+        For Each m As Object In f.MsgLB.Items
+            If CStr(m).Contains(text) Then Return True
+        Next
+        Return False
+    End Function
+End Module
