@@ -3,27 +3,31 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 Module Dialogs
-    ' Applies one step to each modal dialog that comes to the top, in order.
+    Private t As Timer
+
+    ' Applies one step to each modal dialog that comes to the top, in order; an earlier test's steps are dropped.
     Public Sub Answer(ByVal ParamArray steps() As Action(Of Form))
         Dim todo As New Queue(Of Action(Of Form))(steps)
         Dim last As Form = Nothing
-        Dim t As New Timer With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               Dim top As Form = Nothing
-                               For Each f As Form In Application.OpenForms
-                                   If f.Visible And f.Modal Then top = f
-                               Next
-                               If top Is Nothing Or top Is last Then Exit Sub
-                               last = top
-                               If todo.Count = 0 Then
-                                   t.Stop()
-                               Else
-                                   ' Run after this tick, since a step may open another modal dialog.
-                                   Dim [step] As Action(Of Form) = todo.Dequeue()
-                                   top.BeginInvoke([step], top)
-                               End If
-                           End Sub
-        t.Start()
+        If t IsNot Nothing Then t.Stop()
+        Dim mine As New Timer With {.Interval = 200}
+        t = mine
+        AddHandler mine.Tick, Sub()
+                                  Dim top As Form = Nothing
+                                  For Each f As Form In Application.OpenForms
+                                      If f.Visible And f.Modal Then top = f
+                                  Next
+                                  If top Is Nothing Or top Is last Then Exit Sub
+                                  last = top
+                                  If todo.Count = 0 Then
+                                      mine.Stop()
+                                  Else
+                                      ' Run after this tick, since a step may open another modal dialog.
+                                      Dim [step] As Action(Of Form) = todo.Dequeue()
+                                      top.BeginInvoke([step], top)
+                                  End If
+                              End Sub
+        mine.Start()
     End Sub
 
     ' A step that clicks the button with this caption.
