@@ -115,4 +115,24 @@ Module Dialogs
         Next
         Return False
     End Function
+
+    ' Starts a program's own build (tests/bin/<configuration>/net48 -> <project>/src/bin/<configuration>/net48)
+    ' as its users do, and tells whether a window with this title opens within 30 seconds.
+    Public Function WindowOpens(ByVal project As String, ByVal exe As String, ByVal arg As String, ByVal title As String) As Boolean
+        Dim here As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c))
+        exe = Path.Combine(here.Parent.Parent.Parent.Parent.FullName, project, "src", "bin", here.Parent.Name, "net48", exe)
+        Dim p As Process = Process.Start(New ProcessStartInfo("mono", """" & exe & """ " & arg) With {.UseShellExecute = False})
+        Try
+            Return Pump(Function() WindowTitles().Contains("""" & title & """"), 30)
+        Finally
+            If Not p.HasExited Then p.Kill()
+        End Try
+    End Function
+
+    Private Function WindowTitles() As String
+        Dim x As Process = Process.Start(New ProcessStartInfo("xwininfo", "-root -tree") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim s As String = x.StandardOutput.ReadToEnd()
+        x.WaitForExit()
+        Return s
+    End Function
 End Module

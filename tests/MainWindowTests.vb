@@ -18,6 +18,12 @@ Public Class MainWindowTests
         main.Close()
     End Sub
 
+    ' A + file on the command line closes the splash at once, and the program goes on to the key.
+    <Fact>
+    Public Sub SplashClosedByAPlusArgumentLeavesTheProgramRunning()
+        Assert.True(WindowOpens("001_cryptic", "cryptic.exe", "none.txt+", "Encryption Default Secret Key"))
+    End Sub
+
     <Fact>
     Public Sub StartEncryptsTheWatchedFolders()
         Dim a As String = NewFolder(), b As String = NewFolder()
@@ -44,7 +50,7 @@ Public Class MainWindowTests
         EncryptData(0, NewFile("back again", a), textConverter.GetBytes("decrypt key     "), textConverter.GetBytes(Cryptic_Version))
         Dim f As Form1 = OpenMain("decrypt key")
         f.ModeCBX.SelectedIndex = 1
-        AddFolder(f, a, "")
+        AddFolder(f, a, "*.txt")
         Assert.True(RunWorker(f))
         Assert.Equal("back again", File.ReadAllText(Path.Combine(a, "file.txt")))
         Assert.True(Shown(f, "decrypted OK"))

@@ -71,21 +71,6 @@ Public Class QuickDecryptTests
     ' The program started as its users start it: its title, and the command line with and without a + file.
     <Theory, InlineData("", "It's Cryptic Quick Decrypt Version 1.0.0.0 (build1)"), InlineData("plain.txt", "ERROR"), InlineData("file.txt+", "Secret Key - Decrypt")>
     Public Sub ProgramStartsAndReadsItsCommandLine(ByVal arg As String, ByVal title As String)
-        ' The program's own build (tests/bin/<configuration>/net48 -> 002_decrypticquick/src/bin/<configuration>/net48).
-        Dim here As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c))
-        Dim exe As String = Path.Combine(here.Parent.Parent.Parent.Parent.FullName, "002_decrypticquick", "src", "bin", here.Parent.Name, "net48", "decryptic_quick.exe")
-        Dim p As Process = Process.Start(New ProcessStartInfo("mono", """" & exe & """ " & arg) With {.UseShellExecute = False})
-        Try
-            Assert.True(Pump(Function() WindowTitles().Contains("""" & title & """"), 30))
-        Finally
-            p.Kill()
-        End Try
+        Assert.True(WindowOpens("002_decrypticquick", "decryptic_quick.exe", arg, title))
     End Sub
-
-    Private Function WindowTitles() As String
-        Dim x As Process = Process.Start(New ProcessStartInfo("xwininfo", "-root -tree") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Dim s As String = x.StandardOutput.ReadToEnd()
-        x.WaitForExit()
-        Return s
-    End Function
 End Class

@@ -14,7 +14,10 @@ Public Class FSWClass
         End If
         Dim opt As SearchOption = SearchOption.TopDirectoryOnly
         If FSWsubdir(FSWindex) Then opt = SearchOption.AllDirectories
-        For Each fi As FileInfo In di.GetFiles(FSWfilter(FSWindex), opt)
+        ' Decrypt mode looks for the + twins of the files that the filter names.
+        Dim filter As String = FSWfilter(FSWindex)
+        If Not EncryptMode And filter <> "*.*" Then filter &= "+"
+        For Each fi As FileInfo In di.GetFiles(filter, opt)
             ' Encrypt mode takes the clear files, decrypt mode the + files.
             If (Mid(fi.Name, fi.Name.Length, 1) = "+") <> EncryptMode Then FSWqueue.Enqueue(fi.FullName)
         Next

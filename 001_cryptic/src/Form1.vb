@@ -110,7 +110,7 @@ Public Class Form1
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         Do While MSGqueue.Count > 0
-            MsgLB.Items.Add(MSGqueue.Dequeue)
+            MsgLB.TopIndex = MsgLB.Items.Add(MSGqueue.Dequeue)
         Loop
         StatusLB.Items.Clear()
         For i As Integer = 0 To maxcryptors

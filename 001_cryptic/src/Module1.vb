@@ -19,9 +19,9 @@ Module Module1
     Public SavKey As Integer = 0
     Public WrkThrd As WorkClass
     Public workerMainThread As Thread
-    Public FSWqueue As New Queue
-    Public MSGqueue As New Queue
-    Public SLOWqueue As New Queue
+    Public FSWqueue As Queue = Queue.Synchronized(New Queue)
+    Public MSGqueue As Queue = Queue.Synchronized(New Queue)
+    Public SLOWqueue As Queue = Queue.Synchronized(New Queue)
     Public CryptFile(maxcryptors) As String
     Public CryptStatus(maxcryptors) As Integer
     Public CryptorThread(maxcryptors) As Thread

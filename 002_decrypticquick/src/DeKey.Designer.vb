@@ -58,7 +58,7 @@ Partial Class DeKey
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "DeKey"
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Secret Key"
         Me.ResumeLayout(False)
         Me.PerformLayout()
