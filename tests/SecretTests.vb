@@ -47,12 +47,13 @@ Public Class SecretTests
         Dim entered As String = ""
         s = New Secret
         Answer(Sub(f)
-                   entered = s.TextBox1.Text & "|" & s.TextBox2.Text
+                   entered = s.TextBox1.Text & "|" & s.TextBox2.Text & "|" & s.SaveKeyCB.Checked
                    s.OkBTN.PerformClick()
                End Sub, Click("Yes"))
         s.ShowDialog()
-        Assert.Equal("kept key        |kept key        ", entered)
+        Assert.Equal("kept key        |kept key        |True", entered)
         Assert.Equal("kept key        ", textConverter.GetString(Ekey))
+        Assert.Equal("1", GetKey("Eoptions", "save"))
         SaveKey("Eoptions", "save", "0")
         SavKey = 0
     End Sub

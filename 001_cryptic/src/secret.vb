@@ -96,6 +96,7 @@ Public Class Secret
             End If
             TextBox2.Text = textConverter.GetString(Ekey)
             TextBox1.Text = textConverter.GetString(Ekey)
+            SaveKeyCB.Checked = True    'keeps the saved key unless the user unchecks it
         End If
         Me.Focus()
     End Sub
