@@ -97,9 +97,10 @@ Module Dialogs
         Return f
     End Function
 
-    Public Sub AddFolder(ByVal f As Form1, ByVal folder As String, ByVal filter As String)
+    Public Sub AddFolder(ByVal f As Form1, ByVal folder As String, ByVal filter As String, Optional ByVal subdir As Boolean = False)
         f.FolderTBX.Text = folder
         f.FilterTBX.Text = filter
+        f.SubdirCB.Checked = subdir
         f.AddBTN.PerformClick()
     End Sub
 
