@@ -4,7 +4,7 @@ Public Class Form1
     Private Sub InitTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InitTimer.Tick
         InitTimer.Enabled = False
         If Not SplashDown Then
-            ' The splash cannot close itself unless the licence is unlimited.
+            ' The splash closes itself only for an unlimited licence or a + file on the command line.
             For Each f As Form In Application.OpenForms
                 If TypeOf f Is SplashScreen1 Then
                     f.Close()
