@@ -3,15 +3,29 @@ Public Class SecretTests
     <Fact>
     Public Sub EntriesMustMatchAndYesBuildsThePaddedKey()
         Dim cleared As Boolean = False
+        Dim titles As String = ""
+        Dim closeBox As Action(Of Form) = Sub(f)
+                                              titles &= f.Text & " "
+                                              f.Close()
+                                          End Sub
         Dim s As New Secret
         TerminateMe = False
-        Answer(EnterKey("abc", "abd"), Click("OK"),
+        ' Entries that differ only in case do not match, at OK and at Enter.
+        Answer(EnterKey("abc", "ABC"), closeBox,
+               Sub(f)
+                   s.TextBox1.Text = "abc"
+                   s.TextBox2.Text = "ABC"
+                   ' Enter in the second box, raised as the key raises it.
+                   GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(s.TextBox2, {New KeyEventArgs(Keys.Enter)})
+               End Sub, closeBox,
+               EnterKey("abc", "abd"), Click("OK"),
                Sub(f)
                    cleared = s.TextBox1.Text = "" And s.TextBox2.Text = ""
                    EnterKey("abc")(f)
                End Sub,
                Click("No"), EnterKey("abc"), Click("Yes"))
         s.ShowDialog()
+        Assert.Equal("ERROR ERROR ", titles)
         Assert.True(cleared)
         Assert.Equal("abc             ", textConverter.GetString(Ekey))
         Assert.False(TerminateMe)

@@ -20,7 +20,7 @@ Public Class Secret
                 TextBox1.Focus()
             ElseIf TextBox2.Text.Length = 0 Then
                 TextBox2.Focus()
-            ElseIf StrComp(TextBox1.Text, TextBox2.Text, CompareMethod.Text) <> 0 Then
+            ElseIf StrComp(TextBox1.Text, TextBox2.Text, CompareMethod.Binary) <> 0 Then
                 inError = True
                 MsgBox("Both Secret Key Code entries MUST match before you can continue!", MsgBoxStyle.Exclamation, "ERROR")
                 TextBox2.Text = ""
@@ -109,7 +109,7 @@ Public Class Secret
             TextBox1.Focus()
         ElseIf TextBox2.Text.Length = 0 Then
             TextBox2.Focus()
-        ElseIf StrComp(TextBox1.Text, TextBox2.Text, CompareMethod.Text) <> 0 Then
+        ElseIf StrComp(TextBox1.Text, TextBox2.Text, CompareMethod.Binary) <> 0 Then
             MsgBox("Both Secret Key Code entries MUST match before you can continue!", MsgBoxStyle.Exclamation, "ERROR")
             TextBox2.Text = ""
             TextBox1.Text = ""
