@@ -63,6 +63,28 @@ Public Class EngineTests
         Assert.False(File.Exists(name))
     End Sub
 
+    ' Over 2 GB, past what a 32-bit count holds: encrypt and wipe, then decrypt in cryptic and in Quick Decrypt,
+    ' with AES (Etype 1), which takes a third of TripleDES's time.
+    <Fact>
+    Public Sub FileOverTwoGigabytesGoesBothWays()
+        Etype = 1
+        Eoptions = 2
+        Dim size As Long = Int32.MaxValue + 100L
+        Dim name As String = Path.Combine(NewFolder(), "big.bin")
+        Using big As New FileStream(name, FileMode.Create)
+            big.SetLength(size)
+        End Using
+        Assert.StartsWith("OK", EncryptData(0, name, key, iv))
+        Assert.False(File.Exists(name))
+        Assert.StartsWith("OK", DecryptData(0, name & "+", key, iv))
+        Assert.Equal(size, New FileInfo(name).Length)
+        File.Delete(name)
+        Dim q As New decryptic_quick.Form1 With {.Etype = 1}
+        Assert.Equal("OK", q.ManDecryptData(name & "+", key, iv))
+        Assert.Equal(size, New FileInfo(name).Length)
+        Directory.Delete(Path.GetDirectoryName(name), True)
+    End Sub
+
     <Fact>
     Public Sub RegKeepsValuesAndFolders()
         SaveKey("TestFolder", "text", "value")

@@ -95,7 +95,7 @@ Module Module1
                                         count = fileStreamIn.Read(Data2, 0, 100)
                                         fileStreamIn.Seek(-count, SeekOrigin.Current)
                                         fileStreamIn.Write(Data, 0, count)
-                                        inLen = Convert.ToInt32(inLen + count)
+                                        inLen = inLen + count
                                         CryptStatus(index) = CInt(Math.Round(100 - inLen / actLen * 100, 0))
                                     End While
                                     fileStreamIn.Close()
@@ -114,7 +114,7 @@ Module Module1
                                     count = fileStreamIn.Read(Data2, 0, 100)
                                     fileStreamIn.Seek(-count, SeekOrigin.Current)
                                     fileStreamIn.Write(Data, 0, count)
-                                    inLen = Convert.ToInt32(inLen + count)
+                                    inLen = inLen + count
                                     CryptStatus(index) = CInt(Math.Round(100 - inLen / actLen * 100, 0))
                                 End While
                                 fileStreamIn.Close()
@@ -163,7 +163,7 @@ Module Module1
                 While inLen < actLen
                     count = fileStreamIn.Read(Data, 0, 100)
                     encStream.Write(Data, 0, count)
-                    inLen = Convert.ToInt32(inLen + count)
+                    inLen = inLen + count
                     CryptStatus(index) = CInt(Math.Round(inLen / actLen * 100, 0))
                 End While
                 encStream.Close()
@@ -201,7 +201,7 @@ Module Module1
                                     count = fileStreamIn.Read(Data2, 0, 100)
                                     fileStreamIn.Seek(-count, SeekOrigin.Current)
                                     fileStreamIn.Write(Data, 0, count)
-                                    inLen = Convert.ToInt32(inLen + count)
+                                    inLen = inLen + count
                                     CryptStatus(index) = CInt(Math.Round(100 - inLen / actLen * 100, 0))
                                 End While
                                 fileStreamIn.Close()
@@ -220,7 +220,7 @@ Module Module1
                                 count = fileStreamIn.Read(Data2, 0, 100)
                                 fileStreamIn.Seek(-count, SeekOrigin.Current)
                                 fileStreamIn.Write(Data, 0, count)
-                                inLen = Convert.ToInt32(inLen + count)
+                                inLen = inLen + count
                                 CryptStatus(index) = CInt(Math.Round(100 - inLen / actLen * 100, 0))
                             End While
                             fileStreamIn.Close()
@@ -306,7 +306,7 @@ Module Module1
                     len = encStream.Read(WriteData, 0, 100)
                     If len = 0 Then Exit While
                     fileStreamOut.Write(WriteData, 0, len)
-                    inLen = Convert.ToInt32(inLen + len)
+                    inLen = inLen + len
                     CryptStatus(index) = CInt(Math.Round(inLen / actLen * 100, 0))
                 End While
                 toplevel = "OK File= " & inName & " decrypted OK"

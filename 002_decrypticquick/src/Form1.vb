@@ -78,7 +78,7 @@ Public Class Form1
                     len = tdes.Read(bin, 0, 100)
                     If len = 0 Then Exit While
                     fout.Write(bin, 0, len)
-                    rdlen = Convert.ToInt32(rdlen + len)
+                    rdlen = rdlen + len
 
                     ProgressBar1.Value() = Math.Round(rdlen / totlen * 100, 0)
                 End While
