@@ -101,7 +101,7 @@ Module Module1
                                     fileStreamIn.Close()
                                     infi.Delete()
                                 Else
-                                    'do nothing
+                                    fileStreamIn.Close()
                                 End If
                             Else
                                 'now actually write-wipe it
@@ -230,6 +230,8 @@ Module Module1
                 fileStreamIn.Close()
                 toplevel = "OK File= " & inName & " encrypted OK"
             Catch E As Exception
+                If fileStreamIn IsNot Nothing Then fileStreamIn.Close()
+                If fileStreamOut IsNot Nothing Then fileStreamOut.Close()
                 toplevel = toplevel & "ERR: File= " & inName & " " & E.Message.ToString
             End Try
         Catch E As Exception
@@ -240,7 +242,7 @@ Module Module1
     End Function
 
     Public Function DecryptData(ByVal index As Integer, ByVal inName As String, ByVal rijnKey() As Byte, ByVal rijnIV() As Byte) As String
-        Dim fileStreamOut As FileStream
+        Dim fileStreamIn, fileStreamOut As FileStream
         Dim infi, infi2 As FileInfo
         Dim outName, clearName, toplevel As String
         Dim inLen, actLen, clearlen, clearactLen, inWriteTicks, clearWriteTicks As Long
@@ -284,7 +286,7 @@ Module Module1
                 End If
             End If
 
-            Dim fileStreamIn As New FileStream(inName, FileMode.Open, FileAccess.Read)
+            fileStreamIn = New FileStream(inName, FileMode.Open, FileAccess.Read)
             fileStreamOut = New FileStream(clearName, FileMode.OpenOrCreate, FileAccess.Write)
             fileStreamOut.SetLength(0)
 
@@ -317,6 +319,7 @@ Module Module1
                 encStream.Close()
                 fileStreamIn.Close()
             Catch E As Exception
+                fileStreamIn.Close()
             End Try
             Try
                 fileStreamOut.Close()
@@ -334,6 +337,8 @@ Module Module1
 
         Catch E As Exception
             toplevel = "ERR: File= " & inName & E.Message.ToString
+            If fileStreamIn IsNot Nothing Then fileStreamIn.Close()
+            If fileStreamOut IsNot Nothing Then fileStreamOut.Close() : File.Delete(clearName)
         End Try
         DecryptData = toplevel
     End Function

@@ -3,7 +3,7 @@ Partial Public NotInheritable Class SplashScreen1
         If My.Application.CommandLineArgs.Count > 0 Then
             ArgInFile = Trim$(My.Application.CommandLineArgs(0))
             ' Close does not leave this handler; the rest of it still runs.
-            If Mid$(ArgInFile, ArgInFile.Length, 1) = "+" Then Me.Close()
+            If Strings.Right(ArgInFile, 1) = "+" Then Me.Close()
         End If
 
         If My.Application.Info.Title <> "" Then

@@ -12,12 +12,13 @@ Public Class Form1
     ' Function gets destination filename (OutName) by trimming the "+" character off the filename, duh.
     Public Function ManDecryptData(ByVal inName As String, ByVal rijnKey As Byte(), ByVal rijnIV As Byte()) As String
         Dim msg As String = ""
+        Dim fin, fout As FileStream
+        Dim outName As String = ""
         Try
             Dim finCryptic As New FileInfo(inName)
             If Not finCryptic.Exists Then
                 Return "ERR: file does NOT exist."
             End If
-            Dim outName As String
             If Mid(finCryptic.Name, finCryptic.Name.Length, 1) = "+" Then
                 outName = finCryptic.DirectoryName & "\" & Mid(finCryptic.Name, 1, finCryptic.Name.Length - 1)
             Else
@@ -48,9 +49,9 @@ Public Class Form1
             End If
 
             ' Input file
-            Dim fin As New FileStream(inName, FileMode.Open, FileAccess.Read)
+            fin = New FileStream(inName, FileMode.Open, FileAccess.Read)
             ' Output file
-            Dim fout As New FileStream(outName, FileMode.OpenOrCreate, FileAccess.Write)
+            fout = New FileStream(outName, FileMode.OpenOrCreate, FileAccess.Write)
             fout.SetLength(0)
 
             Dim bin As Byte() = New Byte(100) {}  ' buffer
@@ -90,6 +91,7 @@ Public Class Form1
                 tdes.Close()
                 fin.Close()
             Catch ex2 As Exception
+                fin.Close()
             End Try
 
             Try
@@ -110,6 +112,8 @@ Public Class Form1
             End If
         Catch ex As Exception
             msg = "ERR: " + ex.Message.ToString
+            If fin IsNot Nothing Then fin.Close()
+            If fout IsNot Nothing Then fout.Close() : File.Delete(outName)
         End Try
 
         ' Return the result message
@@ -125,7 +129,7 @@ Public Class Form1
         OpenFileDialog1.FileName = ""
         OpenFileDialog1.Filter = "CRYPTIC files (*+)|*+"
         OpenFileDialog1.FilterIndex = 0
-        OpenFileDialog1.InitialDirectory = CStr(16)
+        OpenFileDialog1.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
 
         Dim Result As DialogResult
 
@@ -235,7 +239,7 @@ Public Class Form1
             ArgInFile = Trim(My.Application.CommandLineArgs.Item(0))
 
             ' Validate File as a Cryptic file
-            If Mid(ArgInFile, ArgInFile.Length, 1) <> "+" Then
+            If Strings.Right(ArgInFile, 1) <> "+" Then
                 MsgBox("ERR: requires a '+' as last byte of filename to identify it as an encrypted file by this application." + vbCrLf + ArgInFile, MsgBoxStyle.OkOnly, "ERROR")
                 End
             End If
