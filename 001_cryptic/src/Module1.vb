@@ -244,8 +244,8 @@ Module Module1
     Public Function DecryptData(ByVal index As Integer, ByVal inName As String, ByVal rijnKey() As Byte, ByVal rijnIV() As Byte) As String
         Dim fileStreamIn, fileStreamOut As FileStream
         Dim infi, infi2 As FileInfo
-        Dim outName, clearName, toplevel As String
-        Dim inLen, actLen, clearlen, clearactLen, inWriteTicks, clearWriteTicks As Long
+        Dim clearName, toplevel As String
+        Dim inLen, actLen, inCreateTicks, clearCreateTicks, inWriteTicks, clearWriteTicks As Long
 
         toplevel = ""
         Try
@@ -265,15 +265,15 @@ Module Module1
 
             infi2 = New FileInfo(clearName)
             If infi2.Exists Then
-                clearlen = infi.CreationTime.Ticks
-                clearactLen = infi2.CreationTime.Ticks
+                inCreateTicks = infi.CreationTime.Ticks
+                clearCreateTicks = infi2.CreationTime.Ticks
                 inWriteTicks = infi.LastWriteTime.Ticks
                 clearWriteTicks = infi2.LastWriteTime.Ticks
-                If clearlen = clearactLen And inWriteTicks = clearWriteTicks Then
+                If inCreateTicks = clearCreateTicks And inWriteTicks = clearWriteTicks Then
                     DecryptData = "OK File= " & inName & " date-time stamp indicated it's already been decrypted."
                     Exit Function
                 End If
-                If clearlen < clearactLen Or inWriteTicks < clearWriteTicks Then
+                If inCreateTicks < clearCreateTicks Or inWriteTicks < clearWriteTicks Then
                     ' Both unencrypted file and encrypted file are NEWER- not OK-skip to avoid inadvertant file destruction
                     DecryptData = "ERR: File= " & inName & " it appears an unencrypted file with a newer date already exists - Skip it."
                     Exit Function
