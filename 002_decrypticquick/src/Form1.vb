@@ -74,14 +74,14 @@ Public Class Form1
 
             Try
                 ' Read from the decrypting stream and write to the output file
-                ProgressBar1.Value() = 0
+                ProgressBar1.Value = 0
                 While (rdlen < totlen)
                     len = tdes.Read(bin, 0, 100)
                     If len = 0 Then Exit While
                     fout.Write(bin, 0, len)
                     rdlen = rdlen + len
 
-                    ProgressBar1.Value() = Math.Round(rdlen / totlen * 100, 0)
+                    ProgressBar1.Value = Math.Round(rdlen / totlen * 100, 0)
                 End While
                 msg = "OK"
             Catch ex As Exception
@@ -121,7 +121,7 @@ Public Class Form1
     End Function
 
     Private Sub SelectFileBTN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectFileBTN.Click
-        ProgressBar1.Value() = 0
+        ProgressBar1.Value = 0
         SelectFileTBX.Text = ""
 
         ' Set filter options and filter index.
@@ -201,7 +201,7 @@ Public Class Form1
                 Dim aans As String = ManDecryptData(SelectFileTBX.Text, Dkey, Pkey)
                 MsgBox(SelectFileTBX.Text + " -> " + aans, MsgBoxStyle.OkOnly, "RESULTS")
                 SelectFileTBX.Text = ""
-                ProgressBar1.Value() = 0
+                ProgressBar1.Value = 0
                 Dkey = textConverter.GetBytes("                ")
                 If cmdlne Then
                     End
