@@ -69,14 +69,14 @@ Public Class Form1
                 rij = SymmetricAlgorithm.Create
             End If
 
-            Dim tdes As CryptoStream = New CryptoStream(fin, rij.CreateDecryptor(rijnKey, _
+            Dim decStream As CryptoStream = New CryptoStream(fin, rij.CreateDecryptor(rijnKey, _
                         rijnIV), CryptoStreamMode.Read)
 
             Try
                 ' Read from the decrypting stream and write to the output file
                 ProgressBar1.Value = 0
                 While (rdlen < totlen)
-                    len = tdes.Read(bin, 0, 100)
+                    len = decStream.Read(bin, 0, 100)
                     If len = 0 Then Exit While
                     fout.Write(bin, 0, len)
                     rdlen = rdlen + len
@@ -88,7 +88,7 @@ Public Class Form1
                 msg = "ERR: " + ex.Message.ToString
             End Try
             Try
-                tdes.Close()
+                decStream.Close()
                 fin.Close()
             Catch ex2 As Exception
                 fin.Close()
